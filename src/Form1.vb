@@ -13,7 +13,7 @@ Imports System.Environment
 
 Public Class Form1
     Public IsRegistered = False
-    Public Event switchTo(ByVal sender As Form, ByVal formName As MyApplication.MyForms)
+    Friend Event switchTo(ByVal sender As Form, ByVal formName As MyApplication.MyForms)
     Public ExecuteDir As String = New IO.FileInfo(Application.ExecutablePath).DirectoryName, BlankArray() As String = {""}, AssocFiles() As String = {""}, PossibleINI() As String = {""}, PossibleREG() As String = {""}, CopyFiles() As String = {""}, ScannedFiles() As String, FileLocation As String = ExecuteDir
     Public UserFiles As Boolean = False, RunApp As Boolean = False, NoMove As Boolean = False, DesktopSC As Boolean = True, NoMoveSpecific As Boolean = False
     Public RestoreComplete As Boolean = False, RestoreFailed As Boolean = False
