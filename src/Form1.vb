@@ -90,7 +90,6 @@ Public Class Form1
             If CommandArgs.Substring(CommandArgs.Length - 4, 4) = ".ini" Or CommandArgs.Substring(CommandArgs.Length - 4, 4) = "rapx" Then
                 ShowInTaskbar = True
                 WindowState = FormWindowState.Minimized
-                ShowInTaskbar = False
                 RestoreApp(CommandArgs)
                 TerminateMe()
             Else
