@@ -136,10 +136,10 @@ Public Class RestoreTests
         Dim start As New ProcessStartInfo("mono", "Template.exe '" & Apps & "\RaTestCli.rapx'") With {.WorkingDirectory = Dir, .UseShellExecute = False}
         start.EnvironmentVariables("SystemRoot") = Drive & "\WINDOWS"
         Using program = Diagnostics.Process.Start(start)
-            'The shareware message comes first: press its OK as a person would
+            'The shareware message comes first: press Return on it as a person would
             Dim until = Now.AddSeconds(60)
             While Not program.HasExited AndAlso Now < until
-                Diagnostics.Process.Start("xdotool", "search --onlyvisible --name ^Template$ windowfocus key Return").WaitForExit()
+                Diagnostics.Process.Start("xdotool", "search --onlyvisible --name ^Template$ key --window %1 Return").WaitForExit()
                 program.WaitForExit(500)
             End While
             If Not program.HasExited Then program.Kill()

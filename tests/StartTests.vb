@@ -40,18 +40,6 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub RegisteringWithAWrongKeyIsRefusedAndNothingIsStored()
-        Dim dir = NewFolder()
-        Directory.SetCurrentDirectory(dir)
-        WriteRuns(dir, 3)
-        FileInfo()
-        Assert.False(Register("Jo Smith", "123456"))
-        Assert.Equal("False", CheckReg())
-        Assert.Equal("", GetInfo())
-        Assert.DoesNotContain("Jo Smith", IO.File.ReadAllText("reg.dat"))
-    End Sub
-
-    <Fact>
     Public Sub EncryptHidesTheDigitsAndDecryptGivesTheNumberBack()
         For Each number As Long In {0, 1, 50, 987654}
             Dim hidden As String = Encrypt(number)
@@ -84,6 +72,7 @@ Public Class StartTests
             form.Button1.PerformClick()
             Assert.Equal({"Please enter the name to register", "The key is not valid for this name"}, boxes.Texts)
             Assert.Equal("False", CheckReg())
+            Assert.False(IO.File.Exists("reg.dat"))
         End Using
     End Sub
 
