@@ -24,7 +24,7 @@ Module Security
     End Sub
     'Answers "True" when registered, "die" once the trial runs are used up, else "False"
     Public Function CheckReg() As String
-        If RegName <> "" AndAlso RegKey = Encrypt(NameSum(RegName)) Then Return "True"
+        If KeyFits(RegName, RegKey) Then Return "True"
         If RunCount >= TrialRuns Then Return "die"
         Return "False"
     End Function
@@ -34,18 +34,19 @@ Module Security
     End Function
     'Registers the name when the key is right for it
     Public Function Register(ByVal name As String, ByVal key As String) As Boolean
-        If name = "" OrElse key <> Encrypt(NameSum(name)) Then Return False
+        If Not KeyFits(name, key) Then Return False
         RegName = name
         RegKey = key
         SaveInfo()
         Return True
     End Function
-    Private Function NameSum(ByVal name As String) As Long
+    'A key fits a name that is not empty when it is Encrypt of the sum of the name's character codes
+    Private Function KeyFits(ByVal name As String, ByVal key As String) As Boolean
         Dim sum As Long = 0
         For Each c As Char In name
             sum += AscW(c)
         Next
-        Return sum
+        Return name <> "" AndAlso key = Encrypt(sum)
     End Function
     Private Sub SaveInfo()
         Dim oWrite As IO.StreamWriter = IO.File.CreateText(LicenceFile)
