@@ -87,7 +87,7 @@ Public Class Form1
         End If
         Dim DirCom As Boolean = False
         If CommandArgs <> "" Then
-            If CommandArgs.Substring(CommandArgs.Length - 4, 4) = ".ini" Or CommandArgs.Substring(CommandArgs.Length - 4, 4) = "rapx" Then
+            If CommandArgs.EndsWith(".ini") Or CommandArgs.EndsWith("rapx") Then
                 ShowInTaskbar = True
                 WindowState = FormWindowState.Minimized
                 RestoreApp(CommandArgs)

@@ -130,7 +130,7 @@ Public Class RestoreTests
     End Sub
 
     <Fact>
-    Public Sub CommandLineRestoresTheScriptWithoutTheWindowAndExits()
+    Public Sub CommandLineRestoresAScriptWithoutTheWindowOrBrowsesAFolder()
         WriteFile(Path.Combine(Apps, "RaTestCli", "cli.exe"), "cli")
         WriteFile(Path.Combine(Apps, "RaTestCli.rapx"), "TARGET", Drive & "\Cli\cli.exe", "COPY \RaTestCli\", Drive & "\Cli\")
         Dim start As New ProcessStartInfo("mono", "Template.exe '" & Apps & "\RaTestCli.rapx'") With {.WorkingDirectory = Dir, .UseShellExecute = False}
@@ -148,5 +148,11 @@ Public Class RestoreTests
         Assert.True(IO.File.Exists(Path.Combine(Drive, "Cli", "cli.exe")))
         Assert.Equal("TargetPath=" & Drive & "\Cli\cli.exe", Shortcut("RaTestCli")(0))
         Assert.Equal(1, RunsIn(Dir))
+        'A folder, even a drive's root, opens the window browsing it
+        Using boxes As New Boxes, form = NewForm1(Dir)
+            CommandArgs = "C:\"
+            form.Show()
+            Assert.Equal("C:\", form.Label3.Text)
+        End Using
     End Sub
 End Class
