@@ -263,7 +263,7 @@ Public Class Form1
 #Region "Task 3: Creation of Array based upon file type"
     Private Function FindWord(ByVal w As String) As Boolean ' Return type must be Boolean.
         WordFoundAt += 1
-        If w.Contains(WordToFind) Then
+        If w = WordToFind Then
             'If the other file has the same name as the one that is currently being looked at,
             '   then True will be returned.
 

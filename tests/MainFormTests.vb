@@ -14,7 +14,8 @@ Public Class MainFormTests
     <Fact>
     Public Sub ScanListsTheCapturesWritesScanDatAndTheNextStartListsThemAgain()
         Dim dir = NewFolder(), apps = NewFolder()
-        For Each file In {"App.ini", "App.reg", "sub\Deep.reg", "sub\Deep.ini", "Tool.rapx", "Lonely.ini", "Stray.reg"}
+        'Edit and Notes are alone too: a name that begins another name is no pair (made in both orders)
+        For Each file In {"App.ini", "App.reg", "sub\Deep.reg", "sub\Deep.ini", "Tool.rapx", "Lonely.ini", "Stray.reg", "Editor.reg", "Edit.ini", "Note.reg", "Notes.ini"}
             WriteFile(Path.Combine(apps, file), "C:\Program Files\x.exe")
         Next
         Dim names = {"App", "Deep", "Tool"}
