@@ -721,6 +721,7 @@ Error1:
         While Not File.Exists(path & filepart)
             tempIndex -= 1
             tempIndex = newpath.LastIndexOf("\", tempIndex)
+            If tempIndex < 0 Then Return newpath
             filepart = newpath.Substring(tempIndex, newpath.Length - tempIndex)
         End While
         Return path & filepart
@@ -872,7 +873,7 @@ Error1:
     End Sub
     Public Sub TerminateMe()
         For Each myProcess As Process In System.Diagnostics.Process.GetProcesses
-            If myProcess.ProcessName & ".exe" = Path.GetFileName(Application.ExecutablePath) Then
+            If myProcess.ProcessName & ".exe" = Path.GetFileName(Application.ExecutablePath) AndAlso myProcess.Id = Process.GetCurrentProcess.Id Then
                 myProcess.Kill()
                 myProcess.Close()
             End If
