@@ -41,7 +41,7 @@ Public Class Form1
         FilStream = Nothing
 
     End Sub
-#Region "Task 1: ,,,,, Main Form"
+#Region "Main Form"
     'This loads the form at start
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Directory.SetCurrentDirectory(ExecuteDir)
@@ -176,7 +176,7 @@ Public Class Form1
         CheckBox3.Checked = UserFiles
         CheckBox5.Checked = DesktopSC
     End Sub
-#Region "Task 2: Form Buttons"
+#Region "Form Buttons"
     'This sets the description for each program
     Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckedListBox1.SelectedIndexChanged
         If CheckedListBox1.SelectedIndex = -1 Then
@@ -260,7 +260,7 @@ Public Class Form1
         End If
     End Sub
 #End Region
-#Region "Task 3: Creation of Array based upon file type"
+#Region "Creation of Array based upon file type"
     Private Function FindWord(ByVal w As String) As Boolean ' Return type must be Boolean.
         WordFoundAt += 1
         If w = WordToFind Then
@@ -368,7 +368,7 @@ Public Class Form1
     End Function
 #End Region
     'This is inserting elements into an array
-#Region "Task: InsertArrayElement<>"
+#Region "InsertArrayElement"
     Public Shared Sub InsertArrayElement(Of T)(ByRef sourceArray() As T, ByVal insertIndex As Integer, ByVal newValue As T)
         Dim i As Integer
         If insertIndex < 0 Then insertIndex = 0
@@ -381,7 +381,7 @@ Public Class Form1
         sourceArray(insertIndex) = newValue
     End Sub
 #End Region
-#Region "Task 4: Scanning of Drive Buttons"
+#Region "Scanning of Drive Buttons"
     'This button will change the applications search location
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         'Defines browser variable as new folderdiablog
@@ -423,8 +423,7 @@ Public Class Form1
     End Sub
 #End Region
 
-    'Task 5: Description Change Subroutine
-#Region "Task 5: Description Change Subroutine"
+#Region "Description Change Subroutine"
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim rDesc As String
         Dim TargetFile As String = CheckedListBox2.Items(CheckedListBox1.SelectedIndex).ToString
@@ -457,7 +456,7 @@ Public Class Form1
 #End Region
 
     'Runs the install commands for each of the applications to be installed
-#Region "Task 6: Runs Install Commands"
+#Region "Runs Install Commands"
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
         'Scans if certain items have been selected(checked)
@@ -476,7 +475,7 @@ Public Class Form1
 
     End Sub
 #End Region
-#Region "Task 6: Installs Only Checked Programs"
+#Region "Installs Only Checked Programs"
     Public Sub RestoreApp(ByVal pathname As String)
         'Restores each individual app
         Dim SysDrive As String = GetEnvironmentVariable("SystemRoot")
