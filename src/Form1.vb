@@ -61,7 +61,7 @@ Public Class Form1
         End If
         ChmdExists = File.Exists(HelpName & ".chm")
         If ChmdExists = False Then
-            resToFile(HelpName & ".chm")
+            ResToFile(HelpName & ".chm")
         End If
 
         'This is loading options from the options file "rApp.ini"
@@ -117,7 +117,7 @@ Public Class Form1
                     End If
                     rLine = oReader.ReadLine()
                 End While
-                oReader.close()
+                oReader.Close()
             End If
         End If
 
@@ -771,7 +771,7 @@ Error1:
         Dim dirs() As DirectoryInfo = oDir.GetDirectories
         'Keep going for each directory
         For i = 0 To dirs.Length - 1
-            If strPath.lastindexof("\") <> (strPath.length - 1) Then strPath = strPath & "\"
+            If strPath.LastIndexOf("\") <> (strPath.Length - 1) Then strPath = strPath & "\"
             InsertArrayElement(Of String)(CopyFiles, CopyFiles.Length, strPath & dirs(i).Name.ToString & "\")
             If strPath.Substring((strPath.Length - 1), 1) = "\" Then
                 strPath = strPath.Substring(0, strPath.Length - 1)
