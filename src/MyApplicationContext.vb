@@ -14,10 +14,10 @@ Public Class MyApplicationContext : Inherits ApplicationContext
                 AddHandler newForm.Closed, AddressOf OnFormClosed
                 newForm.Show()
             Case My.MyApplication.MyForms.form4
-                Dim newFor As New Form4
-                AddHandler newFor.switchTo, AddressOf switchTo
-                AddHandler newFor.Closed, AddressOf OnFormClosed
-                newFor.Show()
+                Dim newForm As New Form4
+                AddHandler newForm.switchTo, AddressOf switchTo
+                AddHandler newForm.Closed, AddressOf OnFormClosed
+                newForm.Show()
         End Select
     End Sub
     Private Sub OnFormClosed(ByVal sender As Object, ByVal e As EventArgs)
